@@ -69,8 +69,8 @@ Public Class frmMain
             ' This must run after check_msg so that a failure is logged with the previous message,
             ' not the one that failed.
             Record_Last_Msg(oMsg)
-            Update_Progress(ii, oFolder.messages.count)
             iTotal += 1
+            Update_Progress(ii, oFolder.messages.count)
             ii += 1
             ' The flag is seen only between messages, after DoEvents has let Exit_App set it.
             If Me.Tag = "closing" Then

@@ -1,0 +1,64 @@
+' The jobs of frmMain, run as the program joins them, over profiles that the tests write for the
+' stubs/MAPI stand-in. One frmMain serves every test, since its table of messages is Shared.
+Public Class FrmMainTests
+    Shared ReadOnly form As frmMain = Load()
+
+    Shared Function Load() As frmMain
+        Dim f As New frmMain
+        f.Show()
+        Return f
+    End Function
+
+    ' Runs a job, closing each message box that it opens; returns their texts.
+    Shared Function Run(ByVal job As Action) As List(Of String)
+        Dim shown As New List(Of String)
+        Dim closer As New Timer With {.Interval = 50}
+        AddHandler closer.Tick, Sub()
+                                    For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot form).ToList()
+                                        shown.Add(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+                                        box.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        job()
+        closer.Dispose()
+        Return shown
+    End Function
+
+    ' Writes a profile of one store and points MAPI_PROFILE at it; each message is a path below
+    ' the store's Inbox and a subject, with " NoTo" or " Corrupt" where it is to be so.
+    Shared Sub Profile(ParamArray messages As String())
+        Dim root As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        For Each m As String In messages
+            Dim file As String = Path.Combine(root, "Mailbox - Test", "Inbox", m.Split(" "c)(0))
+            Directory.CreateDirectory(Path.GetDirectoryName(file))
+            IO.File.WriteAllText(file, "From: Ann <ann@example.com>" & vbLf &
+                If(m.Contains(" NoTo"), "", "To: Bob <bob@example.com>" & vbLf) &
+                If(m.Contains(" Corrupt"), "Content-Transfer-Encoding: base64" & vbLf, "") &
+                "Subject: " & m & vbLf & "Date: Mon, 01 Jun 2026 09:00:00 +0000" & vbLf & vbLf & "Body!")
+        Next
+        Environment.SetEnvironmentVariable("MAPI_PROFILE", root)
+    End Sub
+
+    Shared Function Log() As String()
+        Return If(File.Exists(frmMain.strLogFile), File.ReadAllLines(frmMain.strLogFile), {})
+    End Function
+
+    <Fact>
+    Public Sub Start_lists_every_message_subfolder_first_and_logs_each_failure_with_the_last_good_one()
+        Profile("a.eml Corrupt", "b.eml NoTo", "Sub/c.eml")
+        Dim before As Integer = frmMain.tbMsgs.Rows.Count
+        Assert.Equal({"Done!"}, Run(AddressOf form.Start))
+        Dim rows = frmMain.tbMsgs.Rows.Cast(Of DataRow).Skip(before).ToList()
+        Assert.Equal({"Sub/c.eml", "a.eml Corrupt", "b.eml NoTo"}, rows.Select(Function(r) r("Subject")))
+        Assert.Equal({"Sub", "Inbox", "Inbox"}, rows.Select(Function(r) r("Folder")))
+        Assert.Equal({"Bob", "Bob", "Unknown"}, rows.Select(Function(r) r("Recipient")))
+        Assert.All(rows, Sub(r) Assert.Equal(9, r("ID").Length))
+        Assert.Equal("3", form.lblTotal.Text)
+        Dim lines As String() = Log()
+        Assert.Contains(rows(1)("ID") & " = ", lines(0))
+        Assert.EndsWith("Last Successfully read message is below....", lines(1))
+        Assert.Contains(lines, Function(l) l.EndsWith(vbTab & "Subject = Sub/c.eml"))
+        Assert.Equal(12, lines.Length)
+    End Sub
+End Class
