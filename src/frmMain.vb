@@ -13,7 +13,8 @@ Public Class frmMain
 
     Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Closing is always routed through Exit_App, which logs off MAPI and ends the process
-        ' itself.
+        ' itself; the Application.Exit inside it raises this event again, which then lets it close.
+        If Me.Tag = "closing" Then Exit Sub
         e.Cancel = True
         Exit_App()
     End Sub

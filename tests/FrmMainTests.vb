@@ -61,4 +61,18 @@ Public Class FrmMainTests
         Assert.Contains(lines, Function(l) l.EndsWith(vbTab & "Subject = Sub/c.eml"))
         Assert.Equal(12, lines.Length)
     End Sub
+
+    <Fact>
+    Public Sub File_Exit_ends_the_program_with_status_0()
+        Dim app As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CorruptIMAPIChecker.exe") & """") With {.UseShellExecute = False})
+        form.Hide() ' so that the menu found is the program's
+        Application.DoEvents()
+        Try
+            Process.Start("xdotool", "search --sync --onlyvisible --name ^MenuStrip1$ mousemove --window %1 15 10 click 1 sleep 1 key Down Return").WaitForExit()
+            Assert.True(app.WaitForExit(20000))
+        Finally
+            form.Show()
+        End Try
+        Assert.Equal(0, app.ExitCode)
+    End Sub
 End Class
