@@ -2,10 +2,12 @@
 ' stubs/MAPI stand-in. One frmMain serves every test, since its table of messages is Shared.
 Public Class FrmMainTests
     Shared ReadOnly form As frmMain = Load()
+    Shared loadedLabels As String()
 
     Shared Function Load() As frmMain
         Dim f As New frmMain
         f.Show()
+        loadedLabels = {f.lblFolder.Text, f.lblCurrent.Text, f.lblMax.Text, f.lblOf.Text}
         Return f
     End Function
 
@@ -44,6 +46,17 @@ Public Class FrmMainTests
         Return If(File.Exists(frmMain.strLogFile), File.ReadAllLines(frmMain.strLogFile), {})
     End Function
 
+    Shared Function Cells(ByVal row As DataGridViewRow) As String
+        Return String.Join(",", row.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value)) & ","
+    End Function
+
+    <Fact>
+    Public Sub Load_empties_the_labels_and_gives_the_table_six_columns()
+        Assert.Equal({"", "", "", ""}, loadedLabels)
+        Assert.Equal({"Date Received", "Sender", "Recipient", "Subject", "Folder", "ID"},
+                     frmMain.tbMsgs.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName))
+    End Sub
+
     <Fact>
     Public Sub Start_lists_every_message_subfolder_first_and_logs_each_failure_with_the_last_good_one()
         Profile("a.eml Corrupt", "b.eml NoTo", "Sub/c.eml")
@@ -60,6 +73,44 @@ Public Class FrmMainTests
         Assert.EndsWith("Last Successfully read message is below....", lines(1))
         Assert.Contains(lines, Function(l) l.EndsWith(vbTab & "Subject = Sub/c.eml"))
         Assert.Equal(12, lines.Length)
+    End Sub
+
+    <Fact>
+    Public Sub A_second_Start_deletes_the_log_of_the_first()
+        Profile("a.eml Corrupt")
+        Run(AddressOf form.Start)
+        Run(AddressOf form.Start)
+        Assert.Single(Log(), Function(l) l.EndsWith("below...."))
+    End Sub
+
+    <Fact>
+    Public Sub Save_Selected_logs_one_line_per_selected_row()
+        Profile("a.eml", "b.eml")
+        Run(AddressOf form.Start)
+        form.dgMain.ClearSelection()
+        Assert.Equal({"done"}, Run(AddressOf form.btnSave.PerformClick))
+        Assert.Empty(Log())
+        form.dgMain.Rows(0).Selected = True
+        form.dgMain.Rows(1).Selected = True
+        Run(AddressOf form.btnSave.PerformClick)
+        Dim lines As String() = Log()
+        Assert.Equal(2, lines.Length)
+        For Each i As Integer In {0, 1}
+            Assert.Contains(lines, Function(l) l.EndsWith(Cells(form.dgMain.Rows(i))))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub View_Log_without_a_log_says_so()
+        File.Delete(frmMain.strLogFile)
+        Assert.Equal({"Log doesn't exist!"}, Run(AddressOf form.ViewLogToolStripMenuItem.PerformClick))
+    End Sub
+
+    <Fact>
+    Public Sub Update_Progress_rounds_the_share_onto_the_bar()
+        form.Update_Progress(3, 8)
+        Assert.Equal(38, form.pbMain.Value)
+        Assert.Equal({"3", "8"}, {form.lblCurrent.Text, form.lblMax.Text})
     End Sub
 
     <Fact>
