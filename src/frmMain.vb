@@ -38,19 +38,29 @@ Public Class frmMain
         Dim ii As Integer = 0
         Dim total As Integer = 1
         iTotal = 0
-        ' The log only covers the current run, because it is deleted on each Start.
+        ' The log and the grid only cover the current run, because both are emptied on each Start;
+        ' the grid is bound again when the scan ends.
+        dgMain.DataSource = Nothing
+        tbMsgs.Clear()
         LogFileCheck()
         lblOf.Text = "of"
         oMapi.Logon()
-        For Each ost In oMapi.InfoStores
-            If ost.Name.ToString.ToLower.IndexOf("mailbox") <> -1 Then
-                myStore = ost
-            End If
-        Next
-        oInbox = oMapi.Inbox
-        total = oInbox.messages.count
-        recursive_check(oInbox)
-        oMapi.Logoff()
+        ' Start stays disabled while the scan runs, so that a click that DoEvents lets through
+        ' cannot start a second scan inside this one.
+        btnStart.Enabled = False
+        Try
+            For Each ost In oMapi.InfoStores
+                If ost.Name.ToString.ToLower.IndexOf("mailbox") <> -1 Then
+                    myStore = ost
+                End If
+            Next
+            oInbox = oMapi.Inbox
+            total = oInbox.messages.count
+            recursive_check(oInbox)
+        Finally
+            oMapi.Logoff()
+            btnStart.Enabled = True
+        End Try
         dgMain.DataSource = tbMsgs
         MsgBox("Done!")
     End Sub
@@ -68,8 +78,12 @@ Public Class frmMain
         For Each oMsg In oFolder.messages
             check_msg(oMsg)
             ' This must run after check_msg so that a failure is logged with the previous message,
-            ' not the one that failed.
-            Record_Last_Msg(oMsg)
+            ' not the one that failed. A message whose properties cannot be read is left out of the
+            ' grid, and the scan goes on.
+            Try
+                Record_Last_Msg(oMsg)
+            Catch ex As Exception
+            End Try
             iTotal += 1
             Update_Progress(ii, oFolder.messages.count)
             ii += 1

@@ -28,7 +28,7 @@ Public Class FrmMainTests
     End Function
 
     ' Writes a profile of one store and points MAPI_PROFILE at it; each message is a path below
-    ' the store's Inbox and a subject, with " NoTo" or " Corrupt" where it is to be so.
+    ' the store's Inbox and a subject, with " NoTo", " NoDate" or " Corrupt" where it is to be so.
     Shared Sub Profile(ParamArray messages As String())
         Dim root As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         For Each m As String In messages
@@ -37,7 +37,7 @@ Public Class FrmMainTests
             IO.File.WriteAllText(file, "From: Ann <ann@example.com>" & vbLf &
                 If(m.Contains(" NoTo"), "", "To: Bob <bob@example.com>" & vbLf) &
                 If(m.Contains(" Corrupt"), "Content-Transfer-Encoding: base64" & vbLf, "") &
-                "Subject: " & m & vbLf & "Date: Mon, 01 Jun 2026 09:00:00 +0000" & vbLf & vbLf & "Body!")
+                "Subject: " & m & vbLf & If(m.Contains(" NoDate"), "", "Date: Mon, 01 Jun 2026 09:00:00 +0000" & vbLf) & vbLf & "Body!")
         Next
         Environment.SetEnvironmentVariable("MAPI_PROFILE", root)
     End Sub
@@ -60,9 +60,8 @@ Public Class FrmMainTests
     <Fact>
     Public Sub Start_lists_every_message_subfolder_first_and_logs_each_failure_with_the_last_good_one()
         Profile("a.eml Corrupt", "b.eml NoTo", "Sub/c.eml")
-        Dim before As Integer = frmMain.tbMsgs.Rows.Count
         Assert.Equal({"Done!"}, Run(AddressOf form.Start))
-        Dim rows = frmMain.tbMsgs.Rows.Cast(Of DataRow).Skip(before).ToList()
+        Dim rows = frmMain.tbMsgs.Rows.Cast(Of DataRow).ToList()
         Assert.Equal({"Sub/c.eml", "a.eml Corrupt", "b.eml NoTo"}, rows.Select(Function(r) r("Subject")))
         Assert.Equal({"Sub", "Inbox", "Inbox"}, rows.Select(Function(r) r("Folder")))
         Assert.Equal({"Bob", "Bob", "Unknown"}, rows.Select(Function(r) r("Recipient")))
@@ -73,6 +72,15 @@ Public Class FrmMainTests
         Assert.EndsWith("Last Successfully read message is below....", lines(1))
         Assert.Contains(lines, Function(l) l.EndsWith(vbTab & "Subject = Sub/c.eml"))
         Assert.Equal(12, lines.Length)
+    End Sub
+
+    <Fact>
+    Public Sub Start_goes_on_past_a_message_it_cannot_list_and_runs_once_when_clicked_during_a_scan()
+        Profile("a.eml NoDate", "b.eml")
+        form.BeginInvoke(New Action(AddressOf form.btnStart.PerformClick))
+        Assert.Equal({"Done!"}, Run(AddressOf form.Start))
+        Assert.Equal({"b.eml"}, frmMain.tbMsgs.Rows.Cast(Of DataRow).Select(Function(r) r("Subject")))
+        Assert.Single(Log(), Function(l) l.EndsWith("below...."))
     End Sub
 
     <Fact>
