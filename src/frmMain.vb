@@ -180,7 +180,7 @@ Public Class frmMain
     Public Sub Update_Progress(ByVal iCur As Integer, ByVal iMax As Integer)
         ' For example, 3 of 8 gives 37.5, and CInt rounds that to the even 38. The clamp below
         ' keeps the value within the bar's 0–100 range.
-        Dim iP As Object = CInt((iCur / iMax) * 100)
+        Dim iP As Integer = CInt((iCur / iMax) * 100)
         lblCurrent.Text = iCur
         lblMax.Text = iMax
         If iP > 100 Then iP = 100
