@@ -33,9 +33,8 @@ Public Class frmMain
     End Sub
 
     Public Sub Start()
-        Dim oInbox As New Object
+        Dim oInbox As Object
         Dim myStore, ost As MAPI.InfoStore
-        Dim ii As Integer = 0
         Dim total As Integer = 1
         iTotal = 0
         ' The log and the grid only cover the current run, because both are emptied on each Start;
@@ -142,7 +141,7 @@ Public Class frmMain
     ''' and marks the message as failed.
     ''' </summary>
     Public Sub check_msg(ByRef oMsg As MAPI.Message)
-        Dim oMsgOK As New Object
+        Dim oMsgOK As Object
         Try
             oMsgOK = oMsg.Subject
             oMsgOK = oMsg.Importance
